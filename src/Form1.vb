@@ -154,12 +154,12 @@ Public Class Form1
         Next
 
 
-        txtFileName.Text = "https://content.northwind.example/files/winapp2.ini"
+        txtFileName.Text = My.Settings.DownloadUrl
 
         Dim response As HttpWebResponse
 
         Try
-            Dim request As HttpWebRequest = HttpWebRequest.Create("https://content.northwind.example/files/winapp2.ini")
+            Dim request As HttpWebRequest = HttpWebRequest.Create(My.Settings.DownloadUrl)
             ' This request only checks that the server is reachable before the worker starts. The
             ' worker then opens its own request.
             response = request.GetResponse
@@ -325,12 +325,12 @@ Public Class Form1
             Next
 
 
-            txtFileName.Text = "https://content.northwind.example/files/winapp2.ini"
+            txtFileName.Text = My.Settings.DownloadUrl
 
             Dim response As HttpWebResponse
 
             Try
-                Dim request As HttpWebRequest = HttpWebRequest.Create("https://content.northwind.example/files/winapp2.ini")
+                Dim request As HttpWebRequest = HttpWebRequest.Create(My.Settings.DownloadUrl)
                 response = request.GetResponse
             Catch ex As Exception
                 MsgBox("Could not make a connection to the Northwind server.")
