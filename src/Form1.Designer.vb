@@ -140,7 +140,7 @@ Partial Class Form1
         'btnCancel
         '
         Me.btnCancel.Enabled = False
-        Me.btnCancel.Location = New System.Drawing.Point(345, 443)
+        Me.btnCancel.Location = New System.Drawing.Point(183, 139)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(68, 22)
         Me.btnCancel.TabIndex = 52

@@ -115,7 +115,7 @@ Public Class Form1
         If result = DialogResult.Yes Then
             ' The launch uses the same folder the rules were saved to, whether installed or
             ' portable.
-            System.Diagnostics.Process.Start(path + "\ccleaner.exe")
+            System.Diagnostics.Process.Start(path + "\CCleaner.exe")
             Me.Close()
         Else
             If My.Computer.FileSystem.FileExists(path + "\winapp2.ini") Then
@@ -161,8 +161,9 @@ Public Class Form1
         Try
             Dim request As HttpWebRequest = HttpWebRequest.Create(My.Settings.DownloadUrl)
             ' This request only checks that the server is reachable before the worker starts. The
-            ' worker then opens its own request.
+            ' worker then opens its own request, so this response is closed to free its connection.
             response = request.GetResponse
+            response.Close()
         Catch ex As Exception
             MsgBox("Could not make a connection to the Northwind server.")
             Exit Sub
@@ -271,8 +272,8 @@ Public Class Form1
 
 
     Private Sub DeleteCustomRulesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteCustomRulesToolStripMenuItem.Click
-        ' Windows file names are not case-sensitive, so this is the same file as winapp2.ini.
-        Dim path2 As String = path + "\WinApp2.ini"
+        ' The same file name that the download writes.
+        Dim path2 As String = path + "\winapp2.ini"
         If My.Computer.FileSystem.FileExists(path2) Then
             Try
                 My.Computer.FileSystem.DeleteFile(path2)
@@ -332,6 +333,7 @@ Public Class Form1
             Try
                 Dim request As HttpWebRequest = HttpWebRequest.Create(My.Settings.DownloadUrl)
                 response = request.GetResponse
+                response.Close()
             Catch ex As Exception
                 MsgBox("Could not make a connection to the Northwind server.")
                 Exit Sub
