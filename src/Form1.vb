@@ -131,7 +131,7 @@ Public Class Form1
     Sub ChangeTexts(ByVal length As Long, ByVal position As Integer, ByVal percent As Integer, ByVal speed As Double)
         Label3.Text = "File Size: " & Math.Round(length / 1024, 2) & " KB"
         Label5.Text = "Downloading: " & txtFileName.Text
-        Label4.Text = "Downloaded " & Math.Round(position / 1024, 2) & " KB of " & Math.Round(length / 1024, 2) & "KB (" & ProgressBar1.Value & "%)"
+        Label4.Text = "Downloaded " & Math.Round(position / 1024, 2) & " KB of " & Math.Round(length / 1024, 2) & "KB (" & percent & "%)"
         If speed = -1 Then
             Label2.Text = "Speed: calculating..."
         Else
@@ -176,7 +176,7 @@ Public Class Form1
         btnDownload.Enabled = False
         btnCancel.Enabled = True
         btnCancel.Visible = True
-        BackgroundWorker1.RunWorkerAsync()
+        BackgroundWorker1.RunWorkerAsync(txtFileName.Text)
     End Sub
 
 
@@ -184,8 +184,8 @@ Public Class Form1
         Dim response As HttpWebResponse
         Dim request As HttpWebRequest
         Try
-            ' The URL is read from txtFileName, which the caller fills in before RunWorkerAsync.
-            request = HttpWebRequest.Create(txtFileName.Text)
+            ' The URL is the text of txtFileName, which the caller hands to RunWorkerAsync.
+            request = HttpWebRequest.Create(e.Argument)
             response = request.GetResponse
         Catch ex As Exception
             MessageBox.Show("An error occurred while downloading file. Possibe causes:" & vbCrLf & _
@@ -204,56 +204,81 @@ Public Class Form1
 
         ' FileMode.Create truncates any existing winapp2.ini, so the old rules are gone as soon as
         ' the download starts.
-        Dim stream As New FileStream(whereToSave, FileMode.Create)
+        Dim stream As FileStream
+        Try
+            stream = New FileStream(whereToSave, FileMode.Create)
+        Catch ex As Exception
+            response.Close()
+            MessageBox.Show("An error occurred while saving file:" & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Dim ddc As DownloadCompleteSafe = AddressOf DownloadComplete
+            Invoke(ddc, True)
+            Exit Sub
+        End Try
 
         Dim sw As New Stopwatch
         ' -1 marks that no speed has been measured yet; ChangeTexts shows "calculating..." for it.
         Dim speed As Double = -1
         Dim sc As Integer = 0
+        Dim timedBytes As Integer = 0
 
         Dim position As Integer
-        While True
-            ' Cancellation is only checked between chunks, so at most one more 4096-byte read
-            ' happens after Cancel.
-            If BackgroundWorker1.CancellationPending Then Exit While
+        Try
+            While True
+                ' Cancellation is only checked between chunks, so at most one more 4096-byte read
+                ' happens after Cancel.
+                If BackgroundWorker1.CancellationPending Then Exit While
 
-            sw.Start()
+                sw.Start()
 
-            Dim buffer(4095) As Byte
+                Dim buffer(4095) As Byte
 
-            Dim n As Integer = response.GetResponseStream.Read(buffer, 0, 4096)
+                Dim n As Integer = response.GetResponseStream.Read(buffer, 0, 4096)
 
-            position += n
-            ' "/" divides as Double and the result is rounded into a Short; for example 2048 of
-            ' 8192 bytes gives 2048 * 100 / 8192 = 25.
-            Dim percent As Short = position * 100 / length
-            ' Progress is reported before the end-of-stream check, so the final call with n = 0
-            ' still shows the full size.
-            Invoke(ctsc, length, position, percent, speed)
+                position += n
+                ' "/" divides as Double and the result is rounded into a Short; for example 2048 of
+                ' 8192 bytes gives 2048 * 100 / 8192 = 25. A server that sends no length gives 0.
+                Dim percent As Short = If(length > 0, position * 100 / length, 0)
+                ' Progress is reported before the end-of-stream check, so the final call with n = 0
+                ' still shows the full size.
+                Invoke(ctsc, length, position, percent, speed)
 
-            If n = 0 Then Exit While
+                If n = 0 Then Exit While
 
-            stream.Write(buffer, 0, n)
-            sw.Stop()
+                stream.Write(buffer, 0, n)
+                sw.Stop()
 
-            sc += 1
-            If sc >= 5 Then
-                ' Five reads of 4096 bytes over the timed seconds; for example 20480 bytes in 500
-                ' ms gives 40960 B/s, shown as 40 KB/s. The stopwatch only runs while chunks are
-                ' read and written.
-                speed = 5 * 4096 / (sw.ElapsedMilliseconds / 1000)
-                sw.Reset()
-                sc = 0
-            End If
+                sc += 1
+                timedBytes += n
+                If sc >= 5 Then
+                    ' The bytes of five reads over the timed seconds; for example 20480 bytes in 500
+                    ' ms gives 40960 B/s, shown as 40 KB/s. The stopwatch only runs while chunks are
+                    ' read and written.
+                    speed = timedBytes / (sw.ElapsedMilliseconds / 1000)
+                    sw.Reset()
+                    sc = 0
+                    timedBytes = 0
+                End If
 
-        End While
+            End While
 
-        response.GetResponseStream.Close()
-        stream.Close()
+            response.GetResponseStream.Close()
+            stream.Close()
+        Catch ex As Exception
+            ' A failed read or write ends the download as a cancel does, so the part written is
+            ' removed below. Closing a stream whose write failed fails once more, so that error is
+            ' passed over.
+            MessageBox.Show("An error occurred while downloading file:" & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            BackgroundWorker1.CancelAsync()
+            response.Close()
+            Try
+                stream.Close()
+            Catch
+            End Try
+        End Try
 
         If BackgroundWorker1.CancellationPending Then
-            ' Because the old file was already overwritten, a cancelled download leaves no rules
-            ' file at all.
+            ' Because the old file was already overwritten, a cancelled or failed download leaves no
+            ' rules file at all.
             IO.File.Delete(whereToSave)
             Dim ddc As DownloadCompleteSafe = AddressOf DownloadComplete
             Invoke(ddc, True)
@@ -303,20 +328,22 @@ Public Class Form1
     End Sub
 
     Private Sub InstallForPortableCCleanerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InstallForPortableCCleanerToolStripMenuItem.Click
+        ' One download at a time: a second one would find the worker busy.
+        If BackgroundWorker1.IsBusy Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         Dim folderDialog As New System.Windows.Forms.FolderBrowserDialog
         folderDialog.Description = "Please select the directory containing portable CCleaner."
         folderDialog.ShowNewFolderButton = False
         If folderDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim folderSelected As String = folderDialog.SelectedPath
-            ' The chosen folder replaces the registry folder for every later download, delete and
-            ' launch.
-            path = folderSelected
             If Not My.Computer.FileSystem.FileExists(folderSelected + "\CCleaner.exe") Then
                 MsgBox("CCleaner.exe could not be found in the directory you selected.")
                 Me.Cursor = Cursors.Default
                 Return
             End If
+            ' The chosen folder replaces the registry folder for every later download, delete and
+            ' launch.
+            path = folderSelected
             Dim processes As Process() = Process.GetProcessesByName("ccleaner")
             For Each Process As Process In processes
                 Try
@@ -335,6 +362,7 @@ Public Class Form1
                 response = request.GetResponse
                 response.Close()
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
                 MsgBox("Could not make a connection to the Northwind server.")
                 Exit Sub
             End Try
@@ -346,7 +374,8 @@ Public Class Form1
             btnDownload.Enabled = False
             btnCancel.Enabled = True
             btnCancel.Visible = True
-            BackgroundWorker1.RunWorkerAsync()
+            Me.Cursor = Cursors.Default
+            BackgroundWorker1.RunWorkerAsync(txtFileName.Text)
 
         Else
 

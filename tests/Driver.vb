@@ -15,6 +15,8 @@ Public Class Driver
     Public Reply As String = "No"
     ' The folder picked in the folder dialog.
     Public PickFolder As String
+    ' How long the server waits before it answers a request, so that a download runs on a while.
+    Public Pause As Integer
     Public Form As CCleaner_Enhancer.Form1
     Private ReadOnly folders As New List(Of String)
     Private ReadOnly listener As New HttpListener
@@ -37,6 +39,7 @@ Public Class Driver
         Try
             While True
                 Dim context As HttpListenerContext = listener.GetContext()
+                Thread.Sleep(Pause)
                 context.Response.ContentLength64 = Rules.Length
                 context.Response.OutputStream.Write(Rules, 0, Rules.Length)
                 context.Response.Close()

@@ -58,6 +58,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub DownloadOntoAFullDiskSaysSo()
+        Using d As New Driver
+            Dim folder As String = d.NewFolder()
+            Dim rules As String = Path.Combine(folder, "winapp2.ini")
+            Process.Start("ln", "-s /dev/full " & rules).WaitForExit()
+            d.Install(folder)
+            d.Show()
+            Driver.Raise(d.Form.btnDownload, "OnClick")
+            Driver.WaitFor(Function() d.Said.Count = 2 AndAlso d.Form.btnDownload.Enabled)
+            Assert.StartsWith("An error occurred while downloading file:", d.Said.First())
+            Assert.Equal("Download aborted", d.Said.Last())
+            Assert.False(File.Exists(rules))
+        End Using
+    End Sub
+
+    <Fact>
     Sub CancelAbortsTheDownload()
         Using d As New Driver
             Dim folder As String = d.NewFolder()
@@ -113,12 +129,19 @@ Public Class Form1Tests
             Assert.Equal("CCleaner.exe could not be found in the directory you selected.", d.Said.Last())
             Assert.False(File.Exists(Path.Combine(d.PickFolder, "winapp2.ini")))
 
+            Dim picked As String = d.NewFolder()
+            d.PickFolder = picked
+            d.PlaceCleaner(picked)
+            d.Pause = 1000
+            d.Form.InstallForPortableCCleanerToolStripMenuItem.PerformClick()
+            ' A second pick while that download runs leaves it alone.
             d.PickFolder = d.NewFolder()
             d.PlaceCleaner(d.PickFolder)
             d.Form.InstallForPortableCCleanerToolStripMenuItem.PerformClick()
             Driver.WaitFor(Function() d.Form.btnDownload.Enabled)
             Assert.Equal("Would you like to run CCleaner now?", d.Said.Last())
-            Assert.Equal(d.Rules, File.ReadAllBytes(Path.Combine(d.PickFolder, "winapp2.ini")))
+            Assert.Equal(d.Rules, File.ReadAllBytes(Path.Combine(picked, "winapp2.ini")))
+            Assert.False(File.Exists(Path.Combine(d.PickFolder, "winapp2.ini")))
         End Using
     End Sub
 
