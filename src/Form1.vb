@@ -27,35 +27,35 @@ Public Class Form1
         doDrag = False
     End Sub
 
-    Private Sub PictureBox2_MouseOver(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownload.MouseHover
+    Private Sub btnDownload_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownload.MouseHover
         btnDownload.Image = My.Resources.Download_Latest_over
     End Sub
-    Private Sub PictureBox2_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownload.MouseDown
+    Private Sub btnDownload_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownload.MouseDown
         btnDownload.Image = My.Resources.Download_Latest_down
     End Sub
-    Private Sub PictureBox2_MouseRelease(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownload.MouseLeave
+    Private Sub btnDownload_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownload.MouseLeave
         btnDownload.Image = My.Resources.Download_Latest
     End Sub
 
-    Private Sub Label3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbX.Click
+    Private Sub lbX_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbX.Click
         Me.Close()
     End Sub
-    Private Sub Label3_Hover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbX.MouseHover
+    Private Sub lbX_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbX.MouseHover
         lbX.ForeColor = Color.Black
     End Sub
-    Private Sub Label3_away(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbX.MouseLeave
+    Private Sub lbX_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbX.MouseLeave
         lbX.ForeColor = Color.DimGray
     End Sub
 
-    Private Sub Llmin_Hover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbMin.MouseHover
+    Private Sub lbMin_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbMin.MouseHover
         lbMin.ForeColor = Color.Black
     End Sub
 
-    Private Sub Lbmin_away(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbMin.MouseLeave
+    Private Sub lbMin_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbMin.MouseLeave
         lbMin.ForeColor = Color.DimGray
     End Sub
 
-    Private Sub Label4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbMin.Click
+    Private Sub lbMin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbMin.Click
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
