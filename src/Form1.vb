@@ -146,9 +146,9 @@ Public Class Form1
         ' Running CCleaner processes are ended before the rules file is replaced. A process that
         ' cannot be killed is ignored.
         Dim processes As Process() = Process.GetProcessesByName("ccleaner")
-        For Each Process As Process In processes
+        For Each cleaner As Process In processes
             Try
-                Process.Kill()
+                cleaner.Kill()
             Catch ex As Exception
             End Try
         Next
@@ -298,12 +298,12 @@ Public Class Form1
 
     Private Sub DeleteCustomRulesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteCustomRulesToolStripMenuItem.Click
         ' The same file name that the download writes.
-        Dim path2 As String = path + "\winapp2.ini"
-        If My.Computer.FileSystem.FileExists(path2) Then
+        Dim rulesFile As String = path + "\winapp2.ini"
+        If My.Computer.FileSystem.FileExists(rulesFile) Then
             Try
-                My.Computer.FileSystem.DeleteFile(path2)
+                My.Computer.FileSystem.DeleteFile(rulesFile)
             Catch ex As Exception
-                MsgBox("It looks like the rules aren't installed or you don't have permission to delete the file. You can manually remove the custom rules by deleting the following file: " & path2)
+                MsgBox("It looks like the rules aren't installed or you don't have permission to delete the file. You can manually remove the custom rules by deleting the following file: " & rulesFile)
                 Exit Sub
             End Try
             MsgBox("The custom rules were successfully removed.")
@@ -345,9 +345,9 @@ Public Class Form1
             ' launch.
             path = folderSelected
             Dim processes As Process() = Process.GetProcessesByName("ccleaner")
-            For Each Process As Process In processes
+            For Each cleaner As Process In processes
                 Try
-                    Process.Kill()
+                    cleaner.Kill()
                 Catch ex As Exception
                 End Try
             Next
