@@ -1,6 +1,5 @@
 Imports System.Net
 Imports System.IO
-Imports Microsoft.Win32
 
 Public Class Form1
     Dim doDrag As Boolean
@@ -69,8 +68,7 @@ Public Class Form1
             path = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\CCleaner", Nothing, Nothing)
             ' Nothing here means the key or its default value is missing, which is treated as "not
             ' installed".
-            Dim key As Object = Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\CCleaner", Nothing, Nothing)
-            If key Is Nothing Then
+            If path Is Nothing Then
                 Dim result As DialogResult = MessageBox.Show("CCleaner is not installed, would you like to visit the website now to download it? Click ""No"" if you wish to use the portable version. ", "CCleaner not installed", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 If result = DialogResult.Yes Then
                     System.Diagnostics.Process.Start("http://piriform.com/ccleaner")
