@@ -230,7 +230,7 @@ Public Class Form1
 
                 Dim buffer(4095) As Byte
 
-                Dim n As Integer = response.GetResponseStream.Read(buffer, 0, 4096)
+                Dim n As Integer = response.GetResponseStream.Read(buffer, 0, buffer.Length)
 
                 position += n
                 ' "/" divides as Double and the result is rounded into a Short; for example 2048 of
